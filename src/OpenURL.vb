@@ -1,0 +1,18 @@
+Public Class OpenURL
+
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        If TextBox1.Text = "http://www." Then
+            MsgBox("Please type in a valid address!", MsgBoxStyle.Information, "Open URL Error")
+
+        End If
+        ' Reached even after the notice, so the dialog always closes.
+        Me.Close()
+    End Sub
+
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
+
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Close()
+    End Sub
+
+End Class
