@@ -3,10 +3,9 @@ Public Class OpenURL
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         If TextBox1.Text = "http://www." Then
             MsgBox("Please type in a valid address!", MsgBoxStyle.Information, "Open URL Error")
-
+        Else
+            Me.Close()
         End If
-        ' Reached even after the notice, so the dialog always closes.
-        Me.Close()
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
